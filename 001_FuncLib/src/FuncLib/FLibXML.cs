@@ -326,7 +326,7 @@ namespace FuncLib
         /// <param name="CData">CData Cells</param>
         /// <param name="xMode">Where to add the node in relation to the node in the xpath parameter</param>
         /// <returns></returns>
-        public static bool XMLNodeAdd(ref XmlDocument xDoc, string xPath, string xNodeName, string xNodeValue, string[] xNodeAttributes, bool CData, FLibXMLModes xMode)
+        public static bool XMLNodeAdd(ref XmlDocument xDoc, string xPath, string xNodeName, string xNodeValue, string[] xNodeAttributes, bool CData = false, FLibXMLModes xMode = FLibXMLModes.Append)
         {
             try
             {
