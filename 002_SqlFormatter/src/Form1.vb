@@ -161,6 +161,14 @@ Public Class Form1
         DoTheWork()
     End Sub
 
+    Private Sub CopyToolStripButton1_Click(sender As Object, e As EventArgs) Handles CopyToolStripButton1.Click
+        Try
+            Clipboard.SetText(txtOut.Text)
+        Catch ex As Exception
+            WriteToErrorLog(msModuleName, "CopyToolStripButton1_Click", ex.Message, Erl)
+        End Try
+    End Sub
+
     Private Sub lstTables_SelectedIndexChanged(sender As Object, e As EventArgs) Handles lstTables.SelectedIndexChanged
     End Sub
 
@@ -444,6 +452,10 @@ Public Class Form1
         DisconnectNow()
     End Sub
 
+    Private Sub cmdConnect_Click(sender As Object, e As EventArgs) Handles cmdConnect.Click
+        ConnectToDB()
+    End Sub
+
     Private Sub MakeTheLoad()
         Try
 
@@ -484,6 +496,14 @@ Public Class Form1
 
     Private Sub cmdMakeLoad_Click(sender As Object, e As EventArgs) Handles cmdMakeLoad.Click
         MakeTheLoad()
+    End Sub
+
+    Private Sub cmdCopyLoadToClipboard_Click(sender As Object, e As EventArgs) Handles cmdCopyLoadToClipboard.Click
+        Try
+            Clipboard.SetText(txtLoad.Text)
+        Catch ex As Exception
+            WriteToErrorLog(msModuleName, "cmdCopyLoadToClipboard_Click", ex.Message, Erl)
+        End Try
     End Sub
 
 End Class
