@@ -1,0 +1,58 @@
+namespace SqlFormatter
+{
+    partial class MainForm
+    {
+        /// <summary>
+        /// Required designer variable.
+        /// </summary>
+        private System.ComponentModel.IContainer components = null;
+
+        /// <summary>
+        /// Clean up any resources being used.
+        /// </summary>
+        /// <param name="disposing">true if managed resources should be disposed; otherwise, false.</param>
+        protected override void Dispose(bool disposing)
+        {
+            if (disposing && (components != null))
+            {
+                components.Dispose();
+            }
+            base.Dispose(disposing);
+        }
+
+        #region Windows Form Designer generated code
+
+        /// <summary>
+        /// Required method for Designer support - do not modify
+        /// the contents of this method with the code editor.
+        /// </summary>
+        private void InitializeComponent()
+        {
+            this.DBcomboBox = new System.Windows.Forms.ComboBox();
+            this.SuspendLayout();
+            // 
+            // DBcomboBox
+            // 
+            this.DBcomboBox.Location = new System.Drawing.Point(12, 12);
+            this.DBcomboBox.Name = "DBcomboBox";
+            this.DBcomboBox.Size = new System.Drawing.Size(260, 21);
+            this.DBcomboBox.TabIndex = 0;
+            // 
+            // MainForm
+            // 
+            this.AutoScaleDimensions = new System.Drawing.SizeF(6F, 13F);
+            this.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font;
+            this.ClientSize = new System.Drawing.Size(284, 61);
+            this.Controls.Add(this.DBcomboBox);
+            this.Name = "MainForm";
+            this.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen;
+            this.Text = "SqlFormatter";
+            this.Shown += new System.EventHandler(this.MainForm_Shown);
+            this.ResumeLayout(false);
+        }
+
+        #endregion
+
+        public System.Windows.Forms.ComboBox DBcomboBox;
+    }
+}
