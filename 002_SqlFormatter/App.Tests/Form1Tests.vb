@@ -14,8 +14,8 @@ Public Class Form1Tests
     Private ReadOnly Form As New Form1
 
     Public Sub New()
-        ' With no Desktop folder, the file dialog starts in the current folder: this one holds no pipes to hang it.
-        Directory.SetCurrentDirectory(ProgramDir)
+        ' Form1's file dialog starts on the Desktop: here the test's own folder, which holds no pipes to hang Mono's dialog.
+        Environment.SetEnvironmentVariable("XDG_DESKTOP_DIR", ProgramDir)
         File.Delete(IniFile)
         File.Delete(ErrorLog)
         File.Delete(Database)
