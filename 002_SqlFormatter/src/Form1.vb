@@ -161,11 +161,14 @@ Public Class Form1
         DoTheWork()
     End Sub
 
-    Private Sub CopyToolStripButton1_Click(sender As Object, e As EventArgs) Handles CopyToolStripButton1.Click
+    ''' <summary>
+    ''' Copy To Clipboard, on either tool bar, copies the box below it.
+    ''' </summary>
+    Private Sub CopyToClipboard_Click(sender As Object, e As EventArgs) Handles CopyToolStripButton1.Click, cmdCopyLoadToClipboard.Click
         Try
-            Clipboard.SetText(txtOut.Text)
+            Clipboard.SetText(If(sender Is CopyToolStripButton1, txtOut.Text, txtLoad.Text))
         Catch ex As Exception
-            WriteToErrorLog(msModuleName, "CopyToolStripButton1_Click", ex.Message, Erl)
+            WriteToErrorLog(msModuleName, "CopyToClipboard_Click", ex.Message, Erl)
         End Try
     End Sub
 
@@ -496,14 +499,6 @@ Public Class Form1
 
     Private Sub cmdMakeLoad_Click(sender As Object, e As EventArgs) Handles cmdMakeLoad.Click
         MakeTheLoad()
-    End Sub
-
-    Private Sub cmdCopyLoadToClipboard_Click(sender As Object, e As EventArgs) Handles cmdCopyLoadToClipboard.Click
-        Try
-            Clipboard.SetText(txtLoad.Text)
-        Catch ex As Exception
-            WriteToErrorLog(msModuleName, "cmdCopyLoadToClipboard_Click", ex.Message, Erl)
-        End Try
     End Sub
 
 End Class
