@@ -33,13 +33,35 @@ namespace DBConnection.Tests
             return (T)dialog.Controls.Find(name, true).Single();
         }
 
-        private void LogIn(string password)
+        private string LogIn(string password)
         {
             Control<RadioButton>("rdbtnSQLLogin").PerformClick();
             dialog.txtBoxServerName.Text = "127.0.0.1," + server.Port;
             dialog.txtBoxUserName.Text = "sa";
             dialog.txtBoxPwd.Text = password;
+            return Connect();
+        }
+
+        /// <summary>
+        /// Clicks Connect as a user would, closing the error box where one shows; returns its title, else null.
+        /// </summary>
+        private string Connect()
+        {
+            string shown = null;
+            var user = new Timer { Interval = 200 };
+            user.Tick += (sender, e) =>
+            {
+                Form box = Application.OpenForms.Cast<Form>().FirstOrDefault(form => form.Text == "Error" && form.Visible);
+                if (box == null)
+                    return;
+                user.Stop();
+                shown = box.Text;
+                box.Close();
+            };
+            user.Start();
             Control<Button>("button1").PerformClick();
+            user.Dispose();
+            return shown;
         }
 
         [Fact]
@@ -48,13 +70,36 @@ namespace DBConnection.Tests
             Assert.True(dialog.Visible);
             Assert.Equal("Data Base Connection", dialog.Text);
 
-            LogIn("Secr3t!");
+            Assert.Null(LogIn("Secr3t!"));
 
             var databases = (DataTable)mainForm.DBcomboBox.DataSource;
             Assert.Equal(new[] { "Please select...", "master", "Sales" }, databases.Rows.Cast<DataRow>().Select(row => (string)row["name"]));
             Assert.Equal(ComboBoxStyle.DropDownList, mainForm.DBcomboBox.DropDownStyle);
             Assert.Contains("User ID=sa", MainForm.ConnectionString);
             Assert.False(dialog.Visible);
+        }
+
+        [Fact]
+        public void ConnectWithWindowsAuthenticationListsTheDatabasesOfLocalhost()
+        {
+            // Windows Authentication connects to localhost on SQL Server's port, with the Kerberos sign-in
+            // stand-in's ticket (the test command sources stubs/Kerberos/start.sh).
+            var localServer = new TdsServer.TdsServer(1433, "sa", "Secr3t!", new[] { "master", "tempdb" });
+            localServer.Start();
+            try
+            {
+                Assert.True(Control<RadioButton>("rdbtnLogin").Checked);
+                Assert.Null(Connect());
+
+                var databases = (DataTable)mainForm.DBcomboBox.DataSource;
+                Assert.Equal(new[] { "Please select...", "master", "tempdb" }, databases.Rows.Cast<DataRow>().Select(row => (string)row["name"]));
+                Assert.Equal("Data Source = localhost; Integrated Security = SSPI;", MainForm.ConnectionString);
+                Assert.False(dialog.Visible);
+            }
+            finally
+            {
+                localServer.Stop();
+            }
         }
 
         [Fact]
@@ -82,23 +127,7 @@ namespace DBConnection.Tests
         [Fact]
         public void AWrongPasswordShowsTheErrorMessageAndKeepsTheDialogOpen()
         {
-            string shown = null;
-            var user = new Timer { Interval = 200 };
-            user.Tick += (sender, e) =>
-            {
-                Form box = Application.OpenForms.Cast<Form>().FirstOrDefault(form => form.Text == "Error" && form.Visible);
-                if (box == null)
-                    return;
-                user.Stop();
-                shown = box.Text;
-                box.Close();
-            };
-            user.Start();
-
-            LogIn("wrong");
-            user.Dispose();
-
-            Assert.Equal("Error", shown);
+            Assert.Equal("Error", LogIn("wrong"));
             Assert.True(dialog.Visible);
             Assert.Null(mainForm.DBcomboBox.DataSource);
         }

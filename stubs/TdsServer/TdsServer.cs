@@ -1,8 +1,10 @@
 // Stand-in for SQL Server, the host that the DBConnection dialog talks to. It listens on loopback and speaks
 // just the TDS (the public [MS-TDS] protocol) that Mono's System.Data.SqlClient sends for the dialog:
-// PRELOGIN, answered without encryption; LOGIN7, accepted for the one SQL login it was started with and
-// refused otherwise with SQL Server's login-failed error; the batch "SELECT name FROM sys.databases",
-// answered with the database names it was started with; any other batch, answered with an error.
+// PRELOGIN, answered without encryption; LOGIN7, accepted for the one SQL login it was started with, and
+// with integrated security where it carries SSPI data (a Windows login: the Kerberos ticket is taken as it
+// comes, unchecked), and refused otherwise with SQL Server's login-failed error; the batch
+// "SELECT name FROM sys.databases", answered with the database names it was started with; any other batch,
+// answered with an error.
 using System;
 using System.Collections.Generic;
 using System.IO;
@@ -187,9 +189,10 @@ namespace TdsServer
             string user = LoginString(login, 40);
             string password = new string(LoginString(login, 44).Select(UnscramblePasswordChar).ToArray());
             bool integratedSecurity = (login[25] & 0x80) != 0;
+            bool sspiData = BitConverter.ToUInt16(login, 80) > 0;
 
             var tokens = new BinaryWriter(new MemoryStream(), Encoding.Unicode);
-            loggedIn = !integratedSecurity && user == m_User && password == m_Password;
+            loggedIn = integratedSecurity ? sspiData : user == m_User && password == m_Password;
             if (!loggedIn)
             {
                 WriteError(tokens, 18456, 1, 14, string.Format("Login failed for user '{0}'.", user));
