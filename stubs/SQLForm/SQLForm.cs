@@ -124,12 +124,15 @@ public class SQLForm
     public void setLeftAlignParaComment(bool value) { }
     public void setlinebreakAfterCloseCaseBracket(bool value) { }
     public void setLineBreakAfterCloseConditionBracket(bool value) { }
+    public void setLineBreakAfterCloseSelectBracket(bool value) { }
     public void setLinebreakAfterCloseInsertBracket(bool value) { }
     public void setLinebreakAfterConcat(bool value) { }
     public void setLinebreakAfterConditionBr(bool value) { }
     public void setlinebreakAfterOpenCaseBracket(bool value) { }
+    public void setLinebreakAfterOpenInsertBracket(bool value) { }
     public void setLinebreakAfterSubSelectBr(bool value) { }
     public void setLinebreakBeforeBlockComment(bool value) { }
+    public void setLinebreakBeforeConcat(bool value) { }
     public void setlinebreakBeforeCloseCaseBracket(bool value) { }
     public void setLineBreakBeforeCloseConditionBracket(bool value) { }
     public void setLinebreakBeforeCloseInsertBracket(bool value) { }

@@ -211,7 +211,7 @@ namespace FuncLib
             {
                 if (XMLNodeExist(ref xDoc, xPath))
                 {
-                    XmlNode xLookupNode = xDoc.DocumentElement.SelectSingleNode(xPath);
+                    XmlNode xLookupNode = xDoc.SelectSingleNode(xPath);
                     return xLookupNode.Attributes;
                 }
                 else
@@ -234,7 +234,7 @@ namespace FuncLib
             {
                 if (XMLNodeExist(ref xDoc, xPath))
                 {
-                    XmlNode xLookupNode = xDoc.DocumentElement.SelectSingleNode(xPath);
+                    XmlNode xLookupNode = xDoc.SelectSingleNode(xPath);
                     XmlDocument xRetDoc = new XmlDocument();
                     xRetDoc.LoadXml(xDoc.ImportNode(xLookupNode, true).OuterXml);
                     return xRetDoc;
@@ -517,6 +517,7 @@ namespace FuncLib
                 //CData
                 if ((CData == true) && (xNodeValue.Trim().Length > 0))
                 {
+                    xLookupNode.InnerXml = string.Empty;
                     xLookupNode.AppendChild(xDoc.CreateCDataSection(xNodeValue));
                 }
 
@@ -674,7 +675,7 @@ namespace FuncLib
                 try
                 {
                     xRootNode = xDoc.SelectSingleNode(xPath);
-                    xChildNode = xRootNode.SelectSingleNode(xPath + "/" + xNodeName);
+                    xChildNode = xRootNode.SelectSingleNode(xNodeName);
 
                     if ((xRootNode == null) || (xChildNode == null))
                         return false;

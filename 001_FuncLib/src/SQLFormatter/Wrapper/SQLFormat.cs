@@ -603,7 +603,7 @@ namespace SQLFormatter.Wrapper
             set
             {
                 m_LineBreakAfterCloseSelectBracket = value;
-                m_SqlForm.setLineBreakBeforeCloseSelectBracket(value);
+                m_SqlForm.setLineBreakAfterCloseSelectBracket(value);
             }
         }
 
@@ -653,7 +653,7 @@ namespace SQLFormatter.Wrapper
             set
             {
                 m_LineBreakAfterOpenInsertBracket = value;
-                m_SqlForm.setLinebreakAfterCloseInsertBracket(value);
+                m_SqlForm.setLinebreakAfterOpenInsertBracket(value);
             }
         }
 
@@ -743,7 +743,7 @@ namespace SQLFormatter.Wrapper
             set
             {
                 m_LineBreakBeforeConcat = value;
-                m_SqlForm.setLinebreakAfterConcat(value);
+                m_SqlForm.setLinebreakBeforeConcat(value);
             }
         }
 
