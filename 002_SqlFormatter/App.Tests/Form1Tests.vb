@@ -128,7 +128,7 @@ Public Class Form1Tests
         Assert.Contains("cmd.Parameters.AddWithValue(""@Age"", MyStructure.Age)" & vbCrLf & "cmd.Parameters.AddWithValue(""@Name"", MyStructure.Name)", Form.txtOut.Text)
 
         Form.cmdMakeLoad.PerformClick()
-        Assert.Contains("sSQL = sSQL & "" FROM tblPeople """, Form.txtLoad.Text)
+        Assert.Contains("sSQL = sSQL & "" FROM tblPeople """ & vbCrLf & "sSQL = sSQL & "" WHERE (((tblPeople.ID)= "" & MyStructure.ID & "")) """, Form.txtLoad.Text)
         Assert.Contains("   Do While (MyReader.Read())" & vbCrLf & vbCrLf & "       MyStructure.Age = MyReader.Item(""Age"")" & vbCrLf & "       MyStructure.Name = MyReader.Item(""Name"")" & vbCrLf & "   Loop", Form.txtLoad.Text)
     End Sub
 

@@ -88,6 +88,7 @@ namespace SqlFormatter
                 da = new SqlDataAdapter(cmd);
                 ds.Clear();
                 da.Fill(ds, "sys.databases");
+                cnn.Close();
 
                 DataRow dr = ds.Tables[0].NewRow();
                 dr["name"] = "0";
@@ -143,7 +144,7 @@ namespace SqlFormatter
 
         private void txtBox_KeyPress(object sender, KeyPressEventArgs e)
         {
-            if ((txtBoxServerName.SelectionStart == 0 && e.KeyChar == ' ') || (txtBoxUserName.SelectionStart == 0 && e.KeyChar == ' ') || (txtBoxPwd.SelectionStart == 0 && e.KeyChar == ' '))
+            if (((TextBox)sender).SelectionStart == 0 && e.KeyChar == ' ')
             {
                 e.Handled = true;
             }

@@ -24,10 +24,9 @@ Public Class Form1
                 MyDB = New OleDb.OleDbConnection
             End If
 
-            ' If the connection is already open, this returns True and ignores the path argument.
+            ' An open connection is closed first, so that the database opened is the one the path names.
             If MyDB.State = ConnectionState.Open Then
-                ConnectToDatabase = True
-                Exit Function
+                MyDB.Close()
             End If
 
             If MyDatabasePath = "" Then
@@ -117,8 +116,8 @@ Public Class Form1
             Next
 
             ' This cuts the trailing ", " from each list, so "[ID], [Name], " becomes "[ID],
-            ' [Name]". If no field is checked the string is empty and Substring throws. The empty
-            ' Catch then leaves txtOut as it was.
+            ' [Name]". If no field is checked the string is empty and Substring throws. The Catch
+            ' then logs the error and leaves txtOut as it was.
             InsertNames = InsertNames.Substring(0, InsertNames.Length - 2).Trim
             InsertValue = InsertValue.Substring(0, InsertValue.Length - 2).Trim
             UpdateNames = UpdateNames.Substring(0, UpdateNames.Length - 2).Trim
@@ -153,7 +152,7 @@ Public Class Form1
             txtOut.Text = Out
 
         Catch ex As Exception
-
+            WriteToErrorLog(msModuleName, "DoTheWork", ex.Message, Erl)
         End Try
     End Sub
 
@@ -399,7 +398,7 @@ Public Class Form1
                             sFieldNames = sFieldNames & cat.Tables(C).Columns(J).Name & ","
                         Next
 
-                        If sFieldNames.Length > 2 Then
+                        If sFieldNames.Length > 0 Then
                             ' This drops the trailing comma, so "ID,Name," becomes "ID,Name".
                             sFieldNames = sFieldNames.Substring(0, sFieldNames.Length - 1)
                         End If
@@ -409,6 +408,7 @@ Public Class Form1
                     End If
                 Next
 
+                LocalcmLookup.Close()
 
                 CheckState()
 
@@ -468,7 +468,7 @@ Public Class Form1
             Out = Out & "Dim sSQL As String = """"" & vbCrLf
             Out = Out & "sSQL = sSQL & "" SELECT *  """ & vbCrLf
             Out = Out & "sSQL = sSQL & "" FROM " & txtTable.Text & " """ & vbCrLf
-            Out = Out & "sSQL = sSQL & "" WHERE (((tblActiveBackup.ID)= "" & MyStructure.ID " & vbCrLf
+            Out = Out & "sSQL = sSQL & "" WHERE (((" & txtTable.Text & ".ID)= "" & MyStructure.ID & "")) """ & vbCrLf
             Out = Out & vbCrLf
 
             Out = Out & "cmd = New OleDb.OleDbCommand(sSQL, db)" & vbCrLf
@@ -493,7 +493,7 @@ Public Class Form1
             txtLoad.Text = Out
 
         Catch ex As Exception
-
+            WriteToErrorLog(msModuleName, "MakeTheLoad", ex.Message, Erl)
         End Try
     End Sub
 

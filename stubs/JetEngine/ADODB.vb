@@ -14,6 +14,11 @@ Namespace ADODB
             Database = JetDatabase.Open(ConnectionString)
         End Sub
 
+        Public Sub Close()
+            Database.Dispose()
+            Database = Nothing
+        End Sub
+
     End Class
 
 End Namespace
