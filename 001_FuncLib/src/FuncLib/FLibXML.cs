@@ -80,7 +80,7 @@ namespace FuncLib
             //returns the position of xmlNode relative to its siblings.
             for (int i = 0; i < xmlNode.ParentNode.ChildNodes.Count; i++)
             {
-                if ((object)xmlNode.ParentNode.ChildNodes[i] == (object)xmlNode)
+                if (xmlNode.ParentNode.ChildNodes[i] == xmlNode)
                 {
                     return i + 1;
                 }
@@ -186,7 +186,7 @@ namespace FuncLib
                 }
 
                 // Set Elment
-                xChild = (XmlElement)xDoc.CreateElement(xNodeName);
+                xChild = xDoc.CreateElement(xNodeName);
                 xChild.InnerXml = xElement;
 
                 //Now, we add this element to xDoc:
@@ -349,8 +349,6 @@ namespace FuncLib
                     return false;
                 }
 
-                delimiter = '=';
-
                 // Set Child
                 xChild = xDoc.CreateElement(xNodeName);
 
@@ -486,8 +484,6 @@ namespace FuncLib
                     return false;
                 }
 
-                delimiter = '=';
-
                 // Update, update, update...
                 if ((CData == false) && (xNodeValue.Trim().Length > 0))
                 {
@@ -565,9 +561,8 @@ namespace FuncLib
                     {
                         foreach (XmlAttribute xAttrib in xNodeAttributes)
                         {
-                            XmlNode xAttrClone = xAttrib.Clone();
-                            XmlAttribute xNewAttribute = xDoc.CreateAttribute(xAttrClone.Name);
-                            xNewAttribute.Value = xAttrClone.Value;
+                            XmlAttribute xNewAttribute = xDoc.CreateAttribute(xAttrib.Name);
+                            xNewAttribute.Value = xAttrib.Value;
                             xLookupNode.Attributes.Append(xNewAttribute);
                         }
                     }
@@ -609,8 +604,6 @@ namespace FuncLib
                 {
                     return false;
                 }
-
-                delimiter = '=';
 
                 //Check For Attributes To Add
                 if (xNodeAttributes != null)
